@@ -1,0 +1,3 @@
+Friend Partial Class PrintComponent
+
+End Class
