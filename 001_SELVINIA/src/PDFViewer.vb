@@ -276,6 +276,20 @@ Public Class PDFViewer
         Public WatermarkB As WatermarkSettings
         Public Margins As marginsettings
 
+        ''' <summary>
+        ''' One page across and down, as fprintdialog's n-up controls start at 1.
+        ''' </summary>
+        Public Sub New()
+            nUpNumPagesH = 1
+            nUpNumPagesV = 1
+        End Sub
+        ''' <summary>
+        ''' Made late-bound by the plug-in with the printer's name.
+        ''' </summary>
+        Public Sub New(ByVal NewPrintername As String)
+            Me.New()
+            Printername = NewPrintername
+        End Sub
     End Class
     Public Enum nUpPageOrder As Integer
         Horizontal = 0
@@ -570,7 +584,10 @@ Public Class PDFViewer
             ' size later pages have. The document margins stay 0 because pages are placed on
             ' the direct content, not through the layout.
             marginDocument = New iTextSharp.text.Document(marginReader.GetPageSizeWithRotation(1), padding_topA, padding_topA, padding_topA, padding_topA)
-            marginWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(marginDocument, New FileStream(outputPath, FileMode.Create))
+            ' iTextSharp.LGPLv2.Core leaves the output stream open on Close, and Mono will not open
+            ' the file again while it is, so each writer's stream is closed here.
+            Dim marginStream As New FileStream(outputPath, FileMode.Create)
+            marginWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(marginDocument, marginStream)
             marginDocument.Open()
             pcb = marginWriter.DirectContent
             For pageInt As Integer = 1 To numberOfPages
@@ -598,6 +615,7 @@ Public Class PDFViewer
             Next pageInt
             marginDocument.Close()
             marginWriter.Close()
+            marginStream.Close()
             retval = True
         Catch ex As Exception
             xGlobal.mylog.AddLogData("AddMargin:", ex.Message, True)
@@ -636,11 +654,13 @@ Public Class PDFViewer
                 Dim pdfDoc As iTextSharp.text.Document = New iTextSharp.text.Document()
                 Dim filename As String = System.IO.Path.GetTempPath
                 filename = System.IO.Path.Combine(filename, "jrpdfempty.pdf")
-                PdfWriter.GetInstance(pdfDoc, New FileStream(filename, FileMode.Create))
+                Dim pdfStream As New FileStream(filename, FileMode.Create)
+                PdfWriter.GetInstance(pdfDoc, pdfStream)
                 pdfDoc.Open()
                 pdfDoc.Add(New Paragraph("Path: " + sourceFile))
                 pdfDoc.Add(New Paragraph("Can not load pdf file"))
                 pdfDoc.Close()
+                pdfStream.Close()
                 sourceFile = filename
             Catch ex As Exception
                 xGlobal.mylog.AddLogData("AddWatermarkImage: create path warning ", ex.Message, True)
@@ -671,7 +691,8 @@ Public Class PDFViewer
                 reader = New PdfReader(sourceFile)
                 PageCount = reader.NumberOfPages
                 firstpagesize = reader.GetPageSizeWithRotation(1)
-                stamper = New PdfStamper(reader, New FileStream(outputFile, FileMode.Create))
+                Dim outputStream As New FileStream(outputFile, FileMode.Create)
+                stamper = New PdfStamper(reader, outputStream)
 
                 Dim Zoom As Long = 0
                 Dim Zoomvalmode As Integer = 0
@@ -787,7 +808,7 @@ Public Class PDFViewer
                         Else
                             drucker_reverse = "0"
                         End If
-                        If MyPrinterSett.PrintMonochrom <> 0 Then
+                        If MyPrinterSett.PrintMonochrom = colormode.Monochrom Then
 
                             drucker_monoc = "1"
                         Else
@@ -873,6 +894,7 @@ Public Class PDFViewer
                     Next
                 End If
                 stamper.Close()
+                outputStream.Close()
                 reader.Close()
                 ' Currentinput records the file that was actually stamped, which is the margin
                 ' copy when margins were applied, not the caller's path.
@@ -1049,7 +1071,7 @@ Public Class PDFViewer
                     End If
                 End If
 
-                Dim isSetCollatemode As Printer_Collate
+                Dim isSetCollatemode As Printer_Collate = Printer_Collate.NoChange
 
                 If SetCollatebyapi Then
                     isSetCollatemode = Printer_Collate.NoChange

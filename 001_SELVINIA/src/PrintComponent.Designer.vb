@@ -1,3 +1,4 @@
+Namespace qPrintComponent
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class PrintComponent
     Inherits System.Windows.Forms.UserControl
@@ -28,3 +29,4 @@ Partial Class PrintComponent
     End Sub
 
 End Class
+End Namespace

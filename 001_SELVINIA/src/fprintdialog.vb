@@ -126,7 +126,7 @@ Friend Class fprintdialog
             .SelectedIndex = xsett.PrintContent
         End With
         'check if pages shall be printed
-        Dim spages As String
+        Dim spages As String = ""
         ' This rebuilds the range text from the stored bounds: 3 and 7 give "3-7", 3 and -1 give
         ' "3-", and 0 and 7 give "-7".
         If xsett.FromPage > 0 Then
@@ -141,8 +141,8 @@ Friend Class fprintdialog
                 spages = "-" & xsett.ToPage.ToString
             End If
         End If
-        ' If both bounds are zero or below, spages is never assigned. An unassigned string equals
-        ' "" in VB, so "Alles" is selected.
+        ' If both bounds are zero or below, spages stays "", so "Alles" is selected and setting
+        ' the empty text raises no TextChanged that would check "Seiten".
         If spages = "" Then
             Me.rballes.Checked = True
         Else
@@ -540,7 +540,13 @@ Friend Class fprintdialog
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' The timer is stopped first so that each burst of changes builds the preview only once.
         Me.Timer1.Enabled = False
-        createtemppreviewpdf()
+        ' Mono raises timer ticks outside Application.ThreadException, so the Reader's error is
+        ' logged here.
+        Try
+            createtemppreviewpdf()
+        Catch ex As Exception
+            mylog.AddLogData("Timer1_Tick", ex.Message, True)
+        End Try
     End Sub
 
     Private Sub NUpright_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUpright.ValueChanged

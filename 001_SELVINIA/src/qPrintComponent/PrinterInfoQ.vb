@@ -409,9 +409,10 @@ Namespace qPrintComponent
             For i As Integer = 0 To num - 1
                 ' Slot i starts length*i bytes in; with 128-byte slots, entry 3 starts at byte
                 ' 384.
-                Dim ofs As Integer = mem.ToInt32 + length * i
+                ' The slots hold UTF-16 text, and the address is 64-bit where the process is.
+                Dim ofs As Long = mem.ToInt64 + length * i
                 Dim memup As New IntPtr(ofs)
-                col.Add(System.Runtime.InteropServices.Marshal.PtrToStringAuto(memup))
+                col.Add(System.Runtime.InteropServices.Marshal.PtrToStringUni(memup))
             Next i
             System.Runtime.InteropServices.Marshal.FreeCoTaskMem(mem)
             Return col
