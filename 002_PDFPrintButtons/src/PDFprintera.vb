@@ -51,7 +51,9 @@ Public Class PDFprintera
             ' BaseDirectory is the application folder, not the working directory, so the path
             ' holds however the process was started.
             Dim s As String = System.AppDomain.CurrentDomain.BaseDirectory
-            s = System.IO.Path.Combine(s, "dotnetplugins\view\SELVINIA.dll")
+            ' Combined part by part: loaded from a path with backslashes, Mono would look for
+            ' SELVINIA's dependencies and its dllmap config beside the host, not in view.
+            s = System.IO.Path.Combine(s, "dotnetplugins", "view", "SELVINIA.dll")
             ' Declared as Object, so every call below binds at run time; a misspelt member fails
             ' only here and ends in the log.
             Dim jrassembly As Object = Assembly.LoadFrom(s)

@@ -197,6 +197,26 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
         Catch ex As Exception
         End Try
     End Sub
+    ''' <summary>
+    ''' Starts the fast-load window on its own STA thread; PDFDispose stops it through fstl.
+    ''' </summary>
+    Private Function PDFInitialize(ByVal ID As IData, ByVal result As IData) As Boolean
+        Try
+            opensettings()
+            If print.fstlinitimer Is Nothing OrElse print.fstlinitimer.IsAlive = False Then
+                print.fstl = New fastloading
+                print.fstlinitimer = New Thread(AddressOf print.fstl.DoWork)
+                print.fstlinitimer.SetApartmentState(ApartmentState.STA)
+                print.fstlinitimer.IsBackground = True
+                print.fstlinitimer.Start()
+            End If
+            result.AsNumber = 0
+            Return True
+        Catch ex As Exception
+            mylog.AddLogData("PDFInitialize", ex.Message, True)
+            Return True
+        End Try
+    End Function
     Private Sub PDFInitializeDo()
         Try
             print.filetoprint = "c:\"

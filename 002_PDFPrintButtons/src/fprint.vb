@@ -452,7 +452,7 @@ Public Class fprint
             End If
             mypdfprinter.PDFViewerInstance.OpenPDf(filetoprint, mypdfprinter.PDFViewerSettingsInstance, Nothing)
             Select Case xAction
-                Case Settingsm.printaktion.System_dialogdirekt
+                Case Settingsm.printaktion.Show_Printdialog
                     ' Cleared before the dialog so a True left from an earlier job cannot count.
                     ' Only a True set while the dialog runs counts as printed.
                     doprintfromdialog = False
@@ -463,7 +463,7 @@ Public Class fprint
                         printresult = 1
                         Exit Sub
                     End If
-                Case Settingsm.printaktion.SystemDialogSVorschau, Settingsm.printaktion.D_PrintPreviewSDialog
+                Case Settingsm.printaktion.Show_Printpreviesilent, Settingsm.printaktion.Show_Printpreviewithdialog
                     doprintfromdialog = False
                     ' Do_overwrite_Action is passed on unchanged. Because buttonnumber > 0,
                     ' printpreview loads this button's settings again before showing.
@@ -531,13 +531,13 @@ Public Class fprint
             mypdfprinter.PrinterSettingsInstance.PRINTSCALING() = mysettings.OPRINTSCALING_Butt(buttonnumber)
             mypdfprinter.PrinterSettingsInstance.RotateAndCenter() = mysettings.ORotateAndCenter_Butt(buttonnumber)
             Select Case mysettings.PAction(buttonnumber)
-                Case Settingsm.printaktion.System_dialogdirekt
+                Case Settingsm.printaktion.Show_Printdialog
                     mypdfprinter.PrinterSettingsInstance.Action() = pdfviewerenums.PrintAction.silent
-                Case Settingsm.printaktion.directprint
+                Case Settingsm.printaktion.Directprint
                     mypdfprinter.PrinterSettingsInstance.Action() = pdfviewerenums.PrintAction.withdialog
-                Case Settingsm.printaktion.SystemDialogSVorschau
+                Case Settingsm.printaktion.Show_Printpreviesilent
                     mypdfprinter.PrinterSettingsInstance.Action() = pdfviewerenums.PrintAction.silent
-                Case Settingsm.printaktion.D_PrintPreviewSDialog
+                Case Settingsm.printaktion.Show_Printpreviewithdialog
                     mypdfprinter.PrinterSettingsInstance.Action() = pdfviewerenums.PrintAction.withdialog
             End Select
             mypdfprinter.PrinterSettingsInstance.OddOrEven() = mysettings.OOddOrEven(buttonnumber)

@@ -69,9 +69,9 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
                 ' notdefined means there is no override, so the button's stored action applies.
                 If useaction = Settingsm.printaktion.notdefined Then useaction = mysettings.PAction(currentprintbutton)
                 Select Case useaction
-                    Case Settingsm.printaktion.printdialog, Settingsm.printaktion.printpdfdialog
+                    Case Settingsm.printaktion.Show_Printdialog, Settingsm.printaktion.Show_Printpreviewithdialog
                         Printwithnetdialog(True, False)
-                    Case Settingsm.printaktion.printdirect, Settingsm.printaktion.printsilent
+                    Case Settingsm.printaktion.Directprint, Settingsm.printaktion.Show_Printpreviesilent
                         Printwithnetdialog(False, False)
                     ' Any action not listed above falls back to printing with the dialog.
                     Case Else
