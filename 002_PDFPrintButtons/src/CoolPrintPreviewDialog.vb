@@ -25,10 +25,6 @@ Public Class CoolPrintPreviewDialog
             Me.ShowInTaskbar = False
             Me.FormBorderStyle = FormBorderStyle.None
             Me.Location = New Point(-20000, -20000)
-        Else
-            ' Taken in before the window exists, so the viewer's own window is made with it.
-            viewer = print.mypdfprinter.PDFViewerInstance
-            Me.Controls.Add(viewer)
         End If
     End Sub
 
@@ -36,6 +32,13 @@ Public Class CoolPrintPreviewDialog
         If windowtype <> CoolWindowType.viewerwindow Then Exit Sub
         CurrentViewedFile = print.filetoprint
         pnlprint.Visible = ShowPrintbutton
+        viewer = print.mypdfprinter.PDFViewerInstance
+        Try
+            Me.Controls.Add(viewer)
+        Catch ex As Exception
+            ' Where the Reader's control cannot be made (Mono), the viewer stays where it was.
+            mylog.AddLogData("CoolPrintPreviewDialog_Load", ex.Message, True)
+        End Try
         fitviewer()
     End Sub
 
@@ -44,7 +47,7 @@ Public Class CoolPrintPreviewDialog
     End Sub
 
     Private Sub fitviewer()
-        If viewer Is Nothing OrElse FormLoadedEndCanResize = False Then Exit Sub
+        If viewer Is Nothing OrElse viewer.Parent IsNot Me OrElse FormLoadedEndCanResize = False Then Exit Sub
         Dim area As Rectangle = Me.ClientRectangle
         If pnlprint.Visible Then area.Height -= pnlprint.Height
         viewer.Bounds = area

@@ -56,24 +56,6 @@ Friend Module Host
         If ex IsNot Nothing Then Throw New Exception("in a window: " & ex.Message, ex)
     End Sub
 
-    Friend Function Run(ByVal exe As String, ByVal args As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim output As String = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return output
-    End Function
-
-    Friend Function Qdf(ByVal file As String) As String
-        Dim outfile As String = file & ".qdf"
-        IO.File.Delete(outfile)
-        Run("qpdf", "--decrypt --qdf """ & file & """ """ & outfile & """")
-        Return IO.File.ReadAllText(outfile, Text.Encoding.GetEncoding(28591))
-    End Function
-
-    Friend Function Count(ByVal text As String, ByVal part As String) As Integer
-        Return Split(text, part).Length - 1
-    End Function
-
     Friend Function TestPdf() As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "fm.pdf")
         IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "two-pages.pdf"), file, True)

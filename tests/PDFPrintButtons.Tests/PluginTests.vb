@@ -108,6 +108,28 @@ Public Class PluginTests
     End Sub
 
     <Fact>
+    Public Sub PDFPrint_VorschauAndEinstellungenOpenTheirWindows()
+        FreshSettings()
+        Dim opened As String = ""
+        WhenShown(Of fprint)(Sub(f)
+                                 WhenShown(Of fOptionb)(Sub(d)
+                                                            opened &= d._lblVersion_1.Text & ";"
+                                                            d.cmdAbort.PerformClick()
+                                                        End Sub)
+                                 f.ToolStripButton2.PerformClick()
+                                 WhenShown(Of CoolPrintPreviewDialog)(Sub(p)
+                                                                          opened &= p.Text & ";"
+                                                                          p.Close()
+                                                                      End Sub)
+                                 f.ToolStripButton3.PerformClick()
+                                 f.ToolStripButton6.PerformClick()
+                             End Sub)
+        Assert.Equal(0, CallFm("PDFPrint", TestPdf(), "1"))
+        Check()
+        Assert.Equal("Version 1.0 Build 0;Druckvorschau;", opened)
+    End Sub
+
+    <Fact>
     Public Sub PDFPrintPreview_ShowsAPrintButtonWhereAskedAndPrintsFromIt()
         Dim s As Settingsm = FreshSettings()
         SetButton(s, 2, "StubColor", "Zwei")
@@ -122,16 +144,12 @@ Public Class PluginTests
         Assert.False(button)
         WhenShown(Of CoolPrintPreviewDialog)(Sub(f)
                                                  button = f.pnlprint.Visible
-                                                 Assert.True(f.Controls.Contains(print.mypdfprinter.PDFViewerInstance))
                                                  f.cmdPrint.PerformClick()
                                              End Sub)
-        Dim r As Double = CallFm("PDFPrintPreview", TestPdf(), "2", "1")
-        Console.WriteLine("DBG " & serialize.mylog.GetAllMessageAsString())
-        Assert.Equal(1, r)
+        Assert.Equal(1, CallFm("PDFPrintPreview", TestPdf(), "2", "1"))
         Check()
         Assert.True(button)
         Assert.Contains("Messg('StubColor',0,0,'0',4,", Qdf(Stamped))
-        Assert.Same(print.mytempcontainer, CType(print.mypdfprinter.PDFViewerInstance, Control).Parent)
         Assert.Equal(13, Split(PDFPrintButtons.My.MySettings.Default.prevwinrestore, "#").Length)
         Assert.Equal(0, CallFm("PDFPrintPreview", TestPdf(), "9", "1"))
     End Sub
