@@ -1,12 +1,13 @@
 #!/usr/bin/env bash
 # Builds everything and runs every test project under Mono; needs DISPLAY (Xvfb), the stub
 # printers (stubs/printers/setup.sh) and MONO_IOMAP=all, which it sets.
-set -e
+set -eo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 dotnet build tests/SELVINIA.Tests/SELVINIA.Tests.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build examples/ViewerExample/ViewerExample.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build tests/PDFPrintButtons.Tests/PDFPrintButtons.Tests.vbproj -nologo -v q -clp:ErrorsOnly
+node --check 001_SELVINIA/src/JRPDFPRINT.js
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 status=0
 rm -f /tmp/xunit.out

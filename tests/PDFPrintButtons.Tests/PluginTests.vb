@@ -51,7 +51,7 @@ Public Class PluginTests
         Assert.Equal(1, CallFm("PDFPrintOut", TestPdf(), "1", "1"))
         Dim q As String = Qdf(Stamped)
         Assert.Contains("Messg('StubMono',0,0,'0',1,", q)
-        Assert.Contains("Print Buttons for Filemaker Demo)Tj", q)
+        Assert.Equal(2, Count(q, "Demo)Tj"))
         Assert.Equal(2, Count(q, "is not licensed)Tj"))
         Dim defaults As String = Run("lpoptions", "-p StubColor -l")
         Assert.Contains("*DuplexNoTumble", defaults)
