@@ -4,7 +4,10 @@
 # trays) and StubMono (monochrome, one tray). Needs cups and cups-client.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
-grep -q '^FileDevice Yes' /etc/cups/cups-files.conf || echo 'FileDevice Yes' >> /etc/cups/cups-files.conf
+if ! grep -q '^FileDevice Yes' /etc/cups/cups-files.conf; then
+  echo 'FileDevice Yes' >> /etc/cups/cups-files.conf
+  pkill -x cupsd && sleep 1 || true   # a running cupsd reads the setting only when it starts
+fi
 if ! lpstat -r 2>/dev/null | grep -q 'is running'; then
   /usr/sbin/cupsd
   for i in $(seq 1 50); do lpstat -r 2>/dev/null | grep -q 'is running' && break; sleep 0.2; done
