@@ -108,21 +108,37 @@ Namespace qPrintComponent
             If Copies > 0 Then fields = fields Or SetShort(dm, ofsCopies, Copies, DM_COPIES)
             If Orientation <> Page_Orientation.NoChange Then fields = fields Or SetShort(dm, ofsOrientation, Orientation, DM_ORIENTATION)
             If Scale > 0 Then fields = fields Or SetShort(dm, ofsScale, Scale, DM_SCALE)
-            If PaperName <> "" AndAlso caps.sPaperNames.IndexOf(PaperName) >= 0 Then
-                fields = fields Or SetShort(dm, ofsPaperSize, caps.Papers(caps.sPaperNames.IndexOf(PaperName)), DM_PAPERSIZE)
+            Dim value As Integer
+            If PaperName <> "" Then
+                value = Pick(caps.sPaperNames, caps.Papers, PaperName)
+                If value >= 0 Then fields = fields Or SetShort(dm, ofsPaperSize, value, DM_PAPERSIZE)
             End If
-            If DefaultSource <> "" AndAlso caps.sBinNames.IndexOf(DefaultSource) >= 0 Then
-                fields = fields Or SetShort(dm, ofsDefaultSource, caps.iBinNames(caps.sBinNames.IndexOf(DefaultSource)), DM_DEFAULTSOURCE)
+            If DefaultSource <> "" Then
+                value = Pick(caps.sBinNames, caps.iBinNames, DefaultSource)
+                If value >= 0 Then fields = fields Or SetShort(dm, ofsDefaultSource, value, DM_DEFAULTSOURCE)
             End If
-            If MediaType <> "" AndAlso caps.MediaNames.IndexOf(MediaType) >= 0 Then
-                Marshal.WriteInt32(dm, ofsMediaType, caps.MediaTypes(caps.MediaNames.IndexOf(MediaType)))
-                fields = fields Or DM_MEDIATYPE
+            If MediaType <> "" Then
+                value = Pick(caps.MediaNames, caps.MediaTypes, MediaType)
+                If value >= 0 Then
+                    Marshal.WriteInt32(dm, ofsMediaType, value)
+                    fields = fields Or DM_MEDIATYPE
+                End If
             End If
             If Color <> Print_Color.NoChange Then fields = fields Or SetShort(dm, ofsColor, Color, DM_COLOR)
             If Duplex <> Page_Duplex.NoChange Then fields = fields Or SetShort(dm, ofsDuplex, Duplex, DM_DUPLEX)
             If Collate <> Printer_Collate.NoChange Then fields = fields Or SetShort(dm, ofsCollate, Collate, DM_COLLATE)
             Marshal.WriteInt32(dm, ofsFields, fields)
             Return _info.Update()
+        End Function
+
+        ''' <summary>
+        ''' The driver's number for name, from its lists of names and numbers; -1 where it has none.
+        ''' Each list is asked for once.
+        ''' </summary>
+        Private Shared Function Pick(ByVal names As Collections.Specialized.StringCollection, ByVal values As Collections.ObjectModel.Collection(Of Integer), ByVal name As String) As Integer
+            Dim i As Integer = names.IndexOf(name)
+            If i < 0 OrElse i >= values.Count Then Return -1
+            Return values(i)
         End Function
 
         Private Shared Function SetShort(ByVal dm As IntPtr, ByVal offset As Integer, ByVal value As Integer, ByVal field As Integer) As Integer
