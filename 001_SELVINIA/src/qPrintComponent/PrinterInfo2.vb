@@ -74,8 +74,9 @@ Namespace qPrintComponent
             Get
                 Dim caps As PrinterInfoQ = Capabilities
                 Dim i As Integer = caps.iBinNames.IndexOf(Marshal.ReadInt16(Ptr, ofsDefaultSource))
-                If i < 0 OrElse i >= caps.sBinNames.Count Then Return ""
-                Return caps.sBinNames(i)
+                Dim names As Collections.Specialized.StringCollection = caps.sBinNames
+                If i < 0 OrElse i >= names.Count Then Return ""
+                Return names(i)
             End Get
         End Property
 
