@@ -117,7 +117,7 @@ Public Class fOptionb
 
     Private Sub storebutton(ByVal i As Integer)
         edit.PName_Butt(i) = CStr(cboPrinter.SelectedItem)
-        edit.FPTrayNum_Butt(i) = CStr(cboTray.SelectedItem)
+        edit.FPTrayNum_Butt(i) = If(CStr(cboTray.SelectedItem), "")
         edit.PAction(i) = CType(cboAction.SelectedIndex, Settingsm.printaktion)
         edit.PDuplex(i) = CType(cboDuplex.SelectedIndex, Settingsm.duplexmode)
         edit.PNextButt(i) = CInt(nudNext.Value)

@@ -24,14 +24,15 @@ Friend Module Host
 
     ''' <summary>
     ''' Once a dialog of type T is shown, runs act on its thread; a failed assertion closes
-    ''' the form and is thrown again by Check.
+    ''' the form and is thrown again by Check. While InvokeRequired is still False, Mono's
+    ''' Invoke would run act on this worker, in the middle of the form's Load.
     ''' </summary>
     Friend Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
         Dim worker As New Thread(Sub()
                                      For tries As Integer = 1 To 150
                                          Thread.Sleep(100)
                                          For Each f As Form In Application.OpenForms
-                                             If TypeOf f Is T AndAlso f.Modal AndAlso f.Visible AndAlso f.IsHandleCreated Then
+                                             If TypeOf f Is T AndAlso f.Modal AndAlso f.Visible AndAlso f.IsHandleCreated AndAlso f.InvokeRequired Then
                                                  f.Invoke(Sub()
                                                               Try
                                                                   act(CType(f, T))

@@ -72,4 +72,26 @@ Public Class SettingsDialogTests
         Assert.Equal("StubColor", s.PName_Butt(1))
         Assert.Equal(before, IO.File.ReadAllText(file))
     End Sub
+
+    <Fact>
+    Public Sub NewPrinterWithoutTray_KeepsTheButtonsOwnValues()
+        Dim s As Settingsm = FreshSettings()
+        SetButton(s, 1, "StubColor", "Rechnung")
+        s.FPTrayNum_Butt(1) = "Fach 2"
+        s.PNextButt(1) = 2
+        SetButton(s, 2, "StubMono", "Kopie")
+        WhenShown(Of fOptionb)(Sub(d)
+                                   d.cboButton.SelectedIndex = 1
+                                   d.cboPrinter.SelectedItem = "StubColor"
+                                   d.cboButton.SelectedIndex = 0
+                                   d.cboButton.SelectedIndex = 1
+                                   Assert.Equal("Kopie", d.txtCaption.Text)
+                                   d.cmdOK.PerformClick()
+                               End Sub)
+        CallFm("PDFPrintSettings", "1")
+        Check()
+        Assert.Equal("StubColor", serialize.mysettings.PName_Butt(2))
+        Assert.Equal("", serialize.mysettings.FPTrayNum_Butt(2))
+        Assert.Equal(0, serialize.mysettings.PNextButt(2))
+    End Sub
 End Class
