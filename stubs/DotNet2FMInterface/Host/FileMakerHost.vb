@@ -2,6 +2,7 @@
 ' part and no more. It loads PDFPrintButtons.dll, finds a function by its name, passes the
 ' command line's values, calls it on an STA thread and prints what comes back.
 '   mono FileMakerHost.exe PDFPrintOut /tmp/a.pdf 1 1
+'   mono FileMakerHost.exe PDFInitialize 1 -- PDFPrint /tmp/a.pdf 1 -- PDFDispose 1
 Imports System.Reflection
 Imports System.Threading
 Imports DotNet2FMInterface
@@ -88,7 +89,7 @@ Public Class FileMakerHost
     Public Shared Function Main(ByVal args() As String) As Integer
         LogThreadExceptions()
         If args.Length = 0 Then
-            Console.WriteLine("usage: FileMakerHost FunctionName [value ...]")
+            Console.WriteLine("usage: FileMakerHost FunctionName [value ...] [-- FunctionName [value ...] ...]")
             Return 2
         End If
         Dim file As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PDFPrintButtons.dll")
@@ -96,9 +97,19 @@ Public Class FileMakerHost
         Dim plugin As IPlugin = CType(Activator.CreateInstance(plugintype), IPlugin)
         Dim env As New Environment
         plugin.Init(env)
-        Dim result As New Data("")
-        Dim returned As Boolean = CallFunction(plugin, args(0), args.Skip(1).ToArray(), result)
-        Console.WriteLine("returned: " & returned & "  result: " & result.AsText)
+        ' A lone -- starts the next call to the same plug-in, as FileMaker keeps it loaded. The
+        ' calls come a second apart, as a user's clicks do: under Mono, libgdiplus crashes when
+        ' PDFInitialize's window thread and the next call build their viewers at the same time.
+        Dim calls As New List(Of List(Of String)) From {New List(Of String)}
+        For Each arg As String In args
+            If arg = "--" Then calls.Add(New List(Of String)) Else calls.Last().Add(arg)
+        Next
+        For Each values As List(Of String) In calls
+            If values IsNot calls(0) Then Thread.Sleep(1000)
+            Dim result As New Data("")
+            Dim returned As Boolean = CallFunction(plugin, values(0), values.Skip(1).ToArray(), result)
+            Console.WriteLine("returned: " & returned & "  result: " & result.AsText)
+        Next
         plugin.Shutdown(env)
         Return 0
     End Function
