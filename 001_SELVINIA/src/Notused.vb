@@ -46,10 +46,10 @@ Module Notused
         oPSI.UseShellExecute = True
         oP = New Process
         oP.StartInfo = oPSI
-        oP.Start()
         ' Waits at most 25 seconds, then ends the process. Kill throws if the process has already
-        ' exited, hence the empty Catch.
-        oP.WaitForExit(25000)
+        ' exited, hence the empty Catch. Start starts no process when the file goes to a viewer
+        ' that already runs, and then there is nothing to wait for.
+        If oP.Start() Then oP.WaitForExit(25000)
         Try
             oP.Kill()
         Catch ex As Exception

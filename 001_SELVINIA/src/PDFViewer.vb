@@ -360,6 +360,8 @@ Public Class PDFViewer
 
 
     Public Function GetSettingsFromDialog(ByVal filename As String, ByRef MyPrinterSett As PDFPrinterSettings) As Boolean
+        ' The dialog of the last call is closed by now and is released before it is replaced.
+        If IsNothing(myprintdiag) = False Then myprintdiag.Dispose()
         myprintdiag = New fprintdialog()
         xGlobal.xsett = MyPrinterSett
         myprintdiag.IniForm(filename)
@@ -560,6 +562,7 @@ Public Class PDFViewer
         Dim numberOfPages As Integer = 0
         Dim marginDocument As iTextSharp.text.Document = Nothing
         Dim marginWriter As iTextSharp.text.pdf.PdfWriter = Nothing
+        Dim marginStream As FileStream = Nothing
         Dim rotation1 As Integer = 0
         Dim currentPageSize As iTextSharp.text.Rectangle
 
@@ -585,8 +588,8 @@ Public Class PDFViewer
             ' the direct content, not through the layout.
             marginDocument = New iTextSharp.text.Document(marginReader.GetPageSizeWithRotation(1), padding_topA, padding_topA, padding_topA, padding_topA)
             ' iTextSharp.LGPLv2.Core leaves the output stream open on Close, and Mono will not open
-            ' the file again while it is, so each writer's stream is closed here.
-            Dim marginStream As New FileStream(outputPath, FileMode.Create)
+            ' the file again while it is, so the stream and the reader are closed on every exit.
+            marginStream = New FileStream(outputPath, FileMode.Create)
             marginWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(marginDocument, marginStream)
             marginDocument.Open()
             pcb = marginWriter.DirectContent
@@ -603,22 +606,25 @@ Public Class PDFViewer
                 newHeightpc = ((oldheight) - (padding_top + padding_bottom)) / (oldheight / 100) * 0.01
                 ' For pages rotated 90 or 270 degrees the matrix swaps x and y with a sign
                 ' flip to match the page rotation, which is why the offsets use the rotated
-                ' height or width. Every other rotation, 180 included, takes the plain scaled
+                ' height or width: 90 starts at the left and top margins, 270 at the right and
+                ' bottom ones. Every other rotation, 180 included, takes the plain scaled
                 ' placement.
                 If rotation1 = 90 Then
                     pcb.AddTemplate(newPage, 0, CSng(newHeightpc * -1), CSng(newWidthpc), 0, padding_left, marginReader.GetPageSizeWithRotation(pageInt).Height - padding_top)
                 ElseIf rotation1 = 270 Then
-                    pcb.AddTemplate(newPage, 0, CSng(newHeightpc), CSng(newWidthpc * -1), 0, marginReader.GetPageSizeWithRotation(pageInt).Width + padding_left, padding_top * -1)
+                    pcb.AddTemplate(newPage, 0, CSng(newHeightpc), CSng(newWidthpc * -1), 0, marginReader.GetPageSizeWithRotation(pageInt).Width - padding_right, padding_bottom)
                 Else
                     pcb.AddTemplate(newPage, CSng(newWidthpc), 0, 0, CSng(newHeightpc), padding_left, padding_bottom)
                 End If
             Next pageInt
             marginDocument.Close()
             marginWriter.Close()
-            marginStream.Close()
             retval = True
         Catch ex As Exception
             xGlobal.mylog.AddLogData("AddMargin:", ex.Message, True)
+        Finally
+            If IsNothing(marginStream) = False Then marginStream.Close()
+            If IsNothing(marginReader) = False Then marginReader.Close()
         End Try
         Return retval
     End Function
@@ -635,6 +641,8 @@ Public Class PDFViewer
         Dim firstpagesize As iTextSharp.text.Rectangle
 
         Dim stamper As iTextSharp.text.pdf.PdfStamper = Nothing
+        Dim outputStream As FileStream = Nothing
+        Dim inputFile As String = sourceFile
         Dim writer As iTextSharp.text.pdf.PdfWriter = Nothing
         Dim cb As iTextSharp.text.pdf.PdfContentByte = Nothing
         watermark = Nothing
@@ -683,7 +691,8 @@ Public Class PDFViewer
                 If IsNothing(MyPrinterSett) = False Then
                     If MyPrinterSett.Margins.Active = True Then
                         Dim filename As String = System.IO.Path.GetTempPath
-                        filename = System.IO.Path.Combine(filename, "pdtempmarg.pdf")
+                        ' Its own name, as the viewer margin copy may be the source here.
+                        filename = System.IO.Path.Combine(filename, "pdtempmargp.pdf")
                         If AddMargin(sourceFile, filename, MyPrinterSett.Margins) = True Then sourceFile = filename
                     End If
                 End If
@@ -691,7 +700,7 @@ Public Class PDFViewer
                 reader = New PdfReader(sourceFile)
                 PageCount = reader.NumberOfPages
                 firstpagesize = reader.GetPageSizeWithRotation(1)
-                Dim outputStream As New FileStream(outputFile, FileMode.Create)
+                outputStream = New FileStream(outputFile, FileMode.Create)
                 stamper = New PdfStamper(reader, outputStream)
 
                 Dim Zoom As Long = 0
@@ -744,6 +753,8 @@ Public Class PDFViewer
                 If IsNothing(MyPrinterSett) = False Then
                     If MyPrinterSett.Action <> PrintAction.NotSet Then
                         If MyPrinterSett.Printername <> "" Then
+                            ' The printer changed for the last print gets its own values back first.
+                            If IsNothing(setprinteroption) = False Then SetAdvancedPrinterOptions(True)
                             setprinteroption = New qPrintComponent.PrintComponent
                             setprinteroption.printername = MyPrinterSett.Printername
                             SetAdvancedPrinterOptions(False)
@@ -842,8 +853,9 @@ Public Class PDFViewer
                         ' numbers, every other value in single quotes, ending with zoom, zoom
                         ' mode and layout. Example start: Messg('P1',0,0,'1',2,'0',... Adding,
                         ' removing or moving a value changes every later position, so the
-                        ' receiving script must change with it.
-                        stamper.JavaScript = "Messg('" + MyPrinterSett.Printername + "'," + drucker_Fromp + "," + _
+                        ' receiving script must change with it. The printer name has its \ and '
+                        ' escaped, so a name such as \\server\Bob's stays one script string.
+                        stamper.JavaScript = "Messg('" + Replace(Replace(MyPrinterSett.Printername, "\", "\\"), "'", "\'") + "'," + drucker_Fromp + "," + _
                             drucker_Top + ",'" + drucker_silent + "'," + _
                             drucker_copies + ",'" + drucker_reverse + "','" + drucker_monoc + "','" + _
                             drucker_oddeve + "','" + drucker_scalin + "','" + drucker_rotate + "','" + _
@@ -894,11 +906,9 @@ Public Class PDFViewer
                     Next
                 End If
                 stamper.Close()
-                outputStream.Close()
-                reader.Close()
-                ' Currentinput records the file that was actually stamped, which is the margin
-                ' copy when margins were applied, not the caller's path.
-                Currentinput = sourceFile
+                ' Currentinput records the caller's path, not the margin copy, so a reload
+                ' applies the margins to the original pages once.
+                Currentinput = inputFile
                 Currentoutput = outputFile
                 retval = True
             Else
@@ -906,6 +916,10 @@ Public Class PDFViewer
             End If
         Catch ex As Exception
             xGlobal.mylog.AddLogData("AddWatermarkImage:", ex.Message, True)
+        Finally
+            ' A failed stamp would otherwise keep the output file open and locked.
+            If IsNothing(outputStream) = False Then outputStream.Close()
+            If IsNothing(reader) = False Then reader.Close()
         End Try
         ' Action is reset to NotSet on every exit, success or failure, and the caller sees
         ' this through the shared object. The print script is therefore embedded once;
@@ -1007,8 +1021,9 @@ Public Class PDFViewer
 
     ''' <summary>
     ''' Static locals keep the printer's previous colour, duplex, collate and tray values
-    ''' between an apply call (dorestore False) and a restore call (True). A value stays
-    ''' NoChange when no change was requested, so restoring leaves it alone.
+    ''' between an apply call (dorestore False) and a restore call (True), which comes before
+    ''' the next apply and when the control is disposed. A value stays NoChange when no change
+    ''' was requested, so restoring leaves it alone.
     ''' </summary>
     Private Sub SetAdvancedPrinterOptions(ByVal dorestore As Boolean)
         Static parkbinnum As String
@@ -1101,6 +1116,7 @@ Public Class PDFViewer
             Else
                 If doset = True Then
                     setprinteroption.Information.PrinterInfo2.DevMode.Copiesall(-1, Page_Orientation.NoChange, "", 0, parkbinnum, "", setintern_Color, setintern_Duplex, setintern_collate)
+                    doset = False
                 End If
             End If
         Catch ex As Exception
@@ -1131,6 +1147,9 @@ Public Class PDFViewer
         Catch ex As Exception
             xGlobal.mylog.AddLogData("PDFViewer_Load:", ex.Message, True)
         End Try
+    End Sub
+    Private Sub PDFViewer_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If IsNothing(setprinteroption) = False Then SetAdvancedPrinterOptions(True)
     End Sub
     Private Sub iniacrolatebinding()
         Try

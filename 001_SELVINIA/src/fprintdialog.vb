@@ -119,6 +119,9 @@ Friend Class fprintdialog
             .Items.Add("Color")
             .SelectedIndex = xsett.PrintMonochrom
         End With
+        ' Checked again now that both combos hold their items: a mode the printer lacks goes
+        ' back to "--" and its combo is disabled.
+        setcontrolsvisiblebysettings()
         With Me.cboDokument
             .Items.Add("Dokument")
             .Items.Add("Dokument und Markierungen")
@@ -253,14 +256,13 @@ Friend Class fprintdialog
         MyviewerSettings.HideToolbar = True
         MyviewerSettings.HideWindowUI = True
         MyviewerSettings.PageMode = PDFViewer.VPageMode.FullScreen
-        ' The margins are written into xsett on every preview rebuild, so xsett holds them even if
-        ' the dialog is later closed with Abbrechen.
-        xsett.Margins.left = CInt(Me.NUpleft.Value)
-        xsett.Margins.right = CInt(Me.NUpright.Value)
-        xsett.Margins.top = CInt(Me.NUptop.Value)
-        xsett.Margins.bottom = CInt(Me.NUpbottom.Value)
-        xsett.Margins.Active = Me.chkmarginon.Checked
-        MyviewerSettings.Margins = xsett.Margins
+        ' The preview takes the margins from the controls into its own settings; xsett gets them
+        ' only on OK.
+        MyviewerSettings.Margins.left = CInt(Me.NUpleft.Value)
+        MyviewerSettings.Margins.right = CInt(Me.NUpright.Value)
+        MyviewerSettings.Margins.top = CInt(Me.NUptop.Value)
+        MyviewerSettings.Margins.bottom = CInt(Me.NUpbottom.Value)
+        MyviewerSettings.Margins.Active = Me.chkmarginon.Checked
         MyviewerSettings.WatermarkA = xsett.WatermarkA
         MyviewerSettings.WatermarkB = xsett.WatermarkB
         Dim tempfile As String = Me.myprintpreviewpath
@@ -350,22 +352,23 @@ Friend Class fprintdialog
             xsett.ToPage = -1
         Else
             ' The case number is the count of dashes. "5" gives 5..5, "3-7" gives 3..7, "-7" gives
-            ' 0..7, "3-" gives 3..-1, where -1 means up to the last page.
+            ' 0..7, "3-" gives 3..-1, where -1 means up to the last page. Text without a number
+            ' reads as 0, so "x" gives 0..0, which prints every page.
             Select Case spages.Length - 1
                 Case 0
-                    xsett.FromPage = CLng(spages(0))
-                    xsett.ToPage = CLng(spages(0))
+                    xsett.FromPage = CLng(Val(spages(0)))
+                    xsett.ToPage = CLng(Val(spages(0)))
                 Case 1
                     If spages(1) <> "" Then
                         If spages(0) <> "" Then
-                            xsett.FromPage = CLng(spages(0))
+                            xsett.FromPage = CLng(Val(spages(0)))
                         Else
                             xsett.FromPage = 0
                         End If
-                        xsett.ToPage = CLng(spages(1))
+                        xsett.ToPage = CLng(Val(spages(1)))
                     Else
                         If spages(0) <> "" Then
-                            xsett.FromPage = CLng(spages(0))
+                            xsett.FromPage = CLng(Val(spages(0)))
                         Else
                             xsett.FromPage = 0
                         End If

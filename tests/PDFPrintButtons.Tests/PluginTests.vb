@@ -54,8 +54,8 @@ Public Class PluginTests
         Assert.Equal(2, Count(q, "Demo)Tj"))
         Assert.Equal(2, Count(q, "is not licensed)Tj"))
         Dim defaults As String = Run("lpoptions", "-p StubColor -l")
-        Assert.Contains("*DuplexNoTumble", defaults)
-        Assert.Contains("*Gray", defaults)
+        Assert.Contains("*None", defaults)
+        Assert.Contains("*RGB", defaults)
         Assert.Equal(0, CallFm("PDFPrintOut", TestPdf(), "9", "1"))
         Assert.Equal(0, CallFm("PDFPrintOut", TestPdf(), "0", "1"))
     End Sub
@@ -74,6 +74,9 @@ Public Class PluginTests
         Assert.Contains("Messg('StubColor',2,0,'0',3,'0','1',", q)
         Assert.Contains("/Duplex /DuplexFlipShortEdge", q)
         Assert.Equal(2, Count(q, "(Kopie)Tj"))
+        Dim defaults As String = Run("lpoptions", "-p StubColor -l")
+        Assert.Contains("*DuplexTumble", defaults)
+        Assert.Contains("*Gray", defaults)
     End Sub
 
     <Fact>

@@ -49,6 +49,9 @@ Public Class SettingsDialogTests
         Run("lpoptions", "-p StubColor -o Duplex=None -o InputSlot=Upper")
         Assert.Equal(1, CallFm("PDFPrintOut", TestPdf(), "1", "1"))
         Assert.Contains("Messg('StubMono',0,0,'0',1,", Qdf(Stamped))
+        Assert.Contains("*None", Run("lpoptions", "-p StubColor -l"))
+        serialize.mysettings.PNextButt(1) = 0
+        Assert.Equal(1, CallFm("PDFPrintOut", TestPdf(), "1", "1"))
         Dim defaults As String = Run("lpoptions", "-p StubColor -l")
         Assert.Contains("*DuplexNoTumble", defaults)
         Assert.Contains("*Lower", defaults)

@@ -82,4 +82,21 @@ Public Class DialogTests
         Assert.Equal("StubMono", ps.Printername)
         Assert.Equal(PDFViewer.duplexmode.None, ps.Duplex)
     End Sub
+
+    <Fact>
+    Public Sub OK_WithAPageRangeWithoutNumbersPrintsAllPages()
+        Dim ps As New PDFViewer.PDFPrinterSettings With {.FromPage = 2, .ToPage = 2}
+        WhenIdle(Sub()
+                     Dim d As fprintdialog = CType(OpenDialog(), fprintdialog)
+                     d.TextBox1.Text = "x"
+                     Try
+                         d.cmdOK.PerformClick()
+                     Catch ex As Exception
+                         d.cmdAbort.PerformClick()
+                     End Try
+                 End Sub)
+        Assert.True(viewer.GetSettingsFromDialog(MakePdf("dialog.pdf", 1), ps))
+        Assert.Equal(0, ps.FromPage)
+        Assert.Equal(0, ps.ToPage)
+    End Sub
 End Class

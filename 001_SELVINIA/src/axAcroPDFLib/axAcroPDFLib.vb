@@ -284,6 +284,7 @@ Private eventMulticaster As AxAcroPDFEventMulticaster
     ''' </summary>
     <System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)> _
     Friend Class AxAcroPDFEventMulticaster
+        Implements AcroPDFLib._IAcroAXDocShimEvents
         Private parent As AxAcroPDF
 
         Friend Sub New(ByVal parent As AxAcroPDF)
@@ -295,12 +296,12 @@ Private eventMulticaster As AxAcroPDFEventMulticaster
         ''' The sender passed on is the host control, not the COM object. The EventArgs carries no
         ''' data from the control.
         ''' </summary>
-        Friend Overridable Sub OnError()
+        Friend Overridable Sub OnError() Implements AcroPDFLib._IAcroAXDocShimEvents.OnError
             Dim e As EventArgs = New System.EventArgs()
             Me.parent.RaiseOnOnError(Me.parent, e)
         End Sub
 
-        Friend Overridable Sub OnMessage()
+        Friend Overridable Sub OnMessage() Implements AcroPDFLib._IAcroAXDocShimEvents.OnMessage
             Dim e As EventArgs = New System.EventArgs()
             Me.parent.RaiseOnOnMessage(Me.parent, e)
         End Sub

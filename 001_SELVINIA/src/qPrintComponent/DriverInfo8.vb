@@ -181,8 +181,8 @@ Namespace qPrintComponent
         <ComponentModel.Description("")> _
         Friend ReadOnly Property MinInboxDriverVerDate() As String
             Get
-                ' This is another FILETIME, read at 26, with the same "Unknown" rule for 0.
-                ' Indices 27 and 28 are not read before the value at 29.
+                ' This is another FILETIME, read at 26, with the same "Unknown" rule for 0. It
+                ' fills 26 and 27, so the version that follows starts at 28.
                 Dim value As Long = Me.GetLongField(26)
                 If value = 0L Then
                     Return "Unknown"
@@ -194,11 +194,12 @@ Namespace qPrintComponent
         <ComponentModel.Description("")> _
         Friend ReadOnly Property MinInboxDriverVerVersion() As String
             Get
-                Dim value As Long = Me.GetLongField(29)
+                Dim value As Long = Me.GetLongField(28)
                 If value = 0L Then
                     Return "Unknown"
                 Else
-                    Return DateTime.FromFileTimeUtc(value).ToShortDateString()
+                    ' A version number of four 16-bit parts, highest first: 10.0.19041.1.
+                    Return String.Join(".", (value >> 48) And &HFFFF, (value >> 32) And &HFFFF, (value >> 16) And &HFFFF, value And &HFFFF)
                 End If
             End Get
         End Property

@@ -380,19 +380,24 @@ Namespace qPrintComponent
             End Select
             ' For example, 10 SHORT entries need 20 bytes.
             Dim mem As IntPtr = System.Runtime.InteropServices.Marshal.AllocCoTaskMem(size * num)
-            qStatic.DeviceCapabilitiesW(_PrinterName, _PortName, CUShort(dc), mem, IntPtr.Zero)
-            For i As Integer = 0 To num - 1
-                Select Case type
-                    Case PtrType.SHORT
-                        ' ReadInt16 is signed, so an entry above 32767 comes back negative.
-                        col.Add(CInt(System.Runtime.InteropServices.Marshal.ReadInt16(mem, size * i)))
-                    Case PtrType.INTEGER
-                        col.Add(CInt(System.Runtime.InteropServices.Marshal.ReadInt32(mem, size * i)))
-                    Case PtrType.LONG
-                        col.Add(CInt(System.Runtime.InteropServices.Marshal.ReadInt64(mem, size * i)))
-                End Select
-            Next i
-            System.Runtime.InteropServices.Marshal.FreeCoTaskMem(mem)
+            Try
+                qStatic.DeviceCapabilitiesW(_PrinterName, _PortName, CUShort(dc), mem, IntPtr.Zero)
+                For i As Integer = 0 To num - 1
+                    Select Case type
+                        Case PtrType.SHORT
+                            ' ReadInt16 is signed, so an entry above 32767 comes back negative.
+                            col.Add(CInt(System.Runtime.InteropServices.Marshal.ReadInt16(mem, size * i)))
+                        Case PtrType.INTEGER
+                            col.Add(CInt(System.Runtime.InteropServices.Marshal.ReadInt32(mem, size * i)))
+                        Case PtrType.LONG
+                            ' An 8-byte entry is a pair of 32-bit values, such as the X and Y of
+                            ' a resolution; the first of the two is read.
+                            col.Add(System.Runtime.InteropServices.Marshal.ReadInt32(mem, size * i))
+                    End Select
+                Next i
+            Finally
+                System.Runtime.InteropServices.Marshal.FreeCoTaskMem(mem)
+            End Try
             Return col
         End Function
 
@@ -405,16 +410,19 @@ Namespace qPrintComponent
             Dim num As Integer = qStatic.DeviceCapabilitiesW(_PrinterName, _PortName, CUShort(dc), IntPtr.Zero, IntPtr.Zero)
             If num <= 0 Then Return col
             Dim mem As IntPtr = System.Runtime.InteropServices.Marshal.AllocCoTaskMem(length * num)
-            qStatic.DeviceCapabilitiesW(_PrinterName, _PortName, CUShort(dc), mem, IntPtr.Zero)
-            For i As Integer = 0 To num - 1
-                ' Slot i starts length*i bytes in; with 128-byte slots, entry 3 starts at byte
-                ' 384.
-                ' The slots hold UTF-16 text, and the address is 64-bit where the process is.
-                Dim ofs As Long = mem.ToInt64 + length * i
-                Dim memup As New IntPtr(ofs)
-                col.Add(System.Runtime.InteropServices.Marshal.PtrToStringUni(memup))
-            Next i
-            System.Runtime.InteropServices.Marshal.FreeCoTaskMem(mem)
+            Try
+                qStatic.DeviceCapabilitiesW(_PrinterName, _PortName, CUShort(dc), mem, IntPtr.Zero)
+                For i As Integer = 0 To num - 1
+                    ' Slot i starts length*i bytes in; with 128-byte slots, entry 3 starts at byte
+                    ' 384.
+                    ' The slots hold UTF-16 text, and the address is 64-bit where the process is.
+                    Dim ofs As Long = mem.ToInt64 + length * i
+                    Dim memup As New IntPtr(ofs)
+                    col.Add(System.Runtime.InteropServices.Marshal.PtrToStringUni(memup))
+                Next i
+            Finally
+                System.Runtime.InteropServices.Marshal.FreeCoTaskMem(mem)
+            End Try
             Return col
         End Function
 
@@ -428,9 +436,9 @@ Namespace qPrintComponent
             qStatic.DeviceCapabilitiesW(_PrinterName, _PortName, CUShort(dc), mem, IntPtr.Zero)
             For i As Integer = 0 To num - 1
                 Dim p As Point = New Point()
-                Dim memup As New IntPtr(mem.ToInt32 + i * 8)
+                Dim memup As New IntPtr(mem.ToInt64 + i * 8)
                 p.X = System.Runtime.InteropServices.Marshal.ReadInt32(memup)
-                memup = New IntPtr(mem.ToInt32 + i * 8 + 4)
+                memup = New IntPtr(mem.ToInt64 + i * 8 + 4)
                 p.Y = System.Runtime.InteropServices.Marshal.ReadInt32(memup)
                 col.Add(p)
             Next i

@@ -28,8 +28,8 @@ Namespace qPrintComponent
 
 
         ''' <summary>
-        ''' The attributes value is kept as given and this class never changes it, so the getters
-        ''' keep reporting it even after a setter has run.
+        ''' The attributes value starts as given and each setter updates it, so the getters report
+        ''' what the setters wrote.
         ''' </summary>
         Friend Sub New(ByVal printerinfo As qSafePrinterInfo, ByVal attributes As Integer)
             _printerinfo = printerinfo
@@ -82,8 +82,8 @@ Namespace qPrintComponent
                 Return GetPrinterAttributes(PrinterAttributes.Direct)
             End Get
             Set(ByVal value As Boolean)
-                ' The setter flips the bit whatever value is assigned; see SetPrinterAttributes.
-                SetPrinterAttributes(PrinterAttributes.Direct)
+                ' The setter sets or clears the bit as assigned; see SetPrinterAttributes.
+                SetPrinterAttributes(PrinterAttributes.Direct, value)
             End Set
         End Property
 
@@ -94,7 +94,7 @@ Namespace qPrintComponent
                 Return GetPrinterAttributes(PrinterAttributes.ScheduleCompletedJobsFirst)
             End Get
             Set(ByVal value As Boolean)
-                SetPrinterAttributes(PrinterAttributes.ScheduleCompletedJobsFirst)
+                SetPrinterAttributes(PrinterAttributes.ScheduleCompletedJobsFirst, value)
             End Set
         End Property
 
@@ -112,7 +112,7 @@ Namespace qPrintComponent
                 Return GetPrinterAttributes(PrinterAttributes.EnableDevQuery)
             End Get
             Set(ByVal value As Boolean)
-                SetPrinterAttributes(PrinterAttributes.EnableDevQuery)
+                SetPrinterAttributes(PrinterAttributes.EnableDevQuery, value)
             End Set
         End Property
 
@@ -122,7 +122,7 @@ Namespace qPrintComponent
                 Return GetPrinterAttributes(PrinterAttributes.KeepPrintedJobs)
             End Get
             Set(ByVal value As Boolean)
-                SetPrinterAttributes(PrinterAttributes.KeepPrintedJobs)
+                SetPrinterAttributes(PrinterAttributes.KeepPrintedJobs, value)
             End Set
         End Property
 
@@ -133,7 +133,7 @@ Namespace qPrintComponent
                 Return GetPrinterAttributes(PrinterAttributes.Queued)
             End Get
             Set(ByVal value As Boolean)
-                SetPrinterAttributes(PrinterAttributes.Queued)
+                SetPrinterAttributes(PrinterAttributes.Queued, value)
             End Set
         End Property
 
@@ -151,7 +151,7 @@ Namespace qPrintComponent
                 Return GetPrinterAttributes(PrinterAttributes.WorkOffline)
             End Get
             Set(ByVal value As Boolean)
-                SetPrinterAttributes(PrinterAttributes.WorkOffline)
+                SetPrinterAttributes(PrinterAttributes.WorkOffline, value)
             End Set
         End Property
 
@@ -207,18 +207,19 @@ Namespace qPrintComponent
         End Function
 
         ''' <summary>
-        ''' Toggles one bit against the stored value, clearing it if set and setting it if clear.
-        ''' For example &amp;H44 with Direct (&amp;H2) gives &amp;H46, and &amp;H46 gives &amp;H44.
-        ''' The stored value is not updated, so repeated calls all write the same result.
+        ''' Sets the bit for True and clears it for False in the stored value, which keeps every
+        ''' earlier change. For example &amp;H44 with Direct (&amp;H2) and True gives &amp;H46,
+        ''' and &amp;H46 with False gives &amp;H44.
         ''' </summary>
-        Private Sub SetPrinterAttributes(ByVal fwt As PrinterAttributes)
+        Private Sub SetPrinterAttributes(ByVal fwt As PrinterAttributes, ByVal value As Boolean)
             Dim [set] As Integer = CInt(fwt)
             Dim local As Integer = Attributes
-            If ([set] And local) = [set] Then
-                local = local Xor [set]
+            If value = False Then
+                local = local And Not [set]
             Else
                 local = local Or [set]
             End If
+            _attributes = local
             ' The attributes field is 13 in the level 2 structure and 2 otherwise. Nothing here
             ' calls Update, so the printer only sees the change once the holder is written back.
             If _printerinfo.Level = 2 Then

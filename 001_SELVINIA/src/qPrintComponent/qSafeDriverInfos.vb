@@ -69,11 +69,11 @@ Namespace qPrintComponent
                             ' Records lie back to back, and record i starts at handle + i ×
                             ' stride. Level 1 has one pointer, so the stride is IntPtrSize. Level
                             ' 2 has six pointer-sized slots, for example 6 × 4 = 24 bytes when
-                            ' IntPtrSize is 4.
-                            current = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 1)
+                            ' IntPtrSize is 4. The address is 64-bit where the process is.
+                            current = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * 1)
                         Case 2
                             result(i - 1) = New DriverInfo2(current)
-                            current = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 6)
+                            current = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * 6)
                         Case Else
                             ' Levels other than 1 and 2 return Nothing when there is at least one
                             ' record.
@@ -106,25 +106,26 @@ Namespace qPrintComponent
                                 ' Dictionary.Add throws on a duplicate name and on a Nothing key,
                                 ' which a null name pointer gives.
                                 Me._collection.Add(Marshal.PtrToStringUni(cptr), New DriverInfo1(iptr))
-                                iptr = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 1)
+                                iptr = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * 1)
                             Case 2
                                 Me._collection.Add(Marshal.PtrToStringUni(cptr), New DriverInfo2(iptr))
-                                iptr = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 6)
+                                iptr = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * 6)
                             Case 3
                                 Me._collection.Add(Marshal.PtrToStringUni(cptr), New DriverInfo3(iptr))
                                 ' Strides in pointer-sized slots per level are 1, 6, 10, 11, 9 and
                                 ' 20. Level 3 with IntPtrSize 4, for example, moves 40 bytes per
-                                ' record.
-                                iptr = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 10)
+                                ' record. With 8-byte pointers the DWORDs of levels 5 and 6 pack
+                                ' two to a slot, so those records take 8 and 17 slots.
+                                iptr = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * 10)
                             Case 4
                                 Me._collection.Add(Marshal.PtrToStringUni(cptr), New DriverInfo4(iptr))
-                                iptr = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 11)
+                                iptr = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * 11)
                             Case 5
                                 Me._collection.Add(Marshal.PtrToStringUni(cptr), New DriverInfo5(iptr))
-                                iptr = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 9)
+                                iptr = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * If(Me.IntPtrSize = 8, 8, 9))
                             Case 6
                                 Me._collection.Add(Marshal.PtrToStringUni(cptr), New DriverInfo6(iptr))
-                                iptr = New IntPtr(Me.handle.ToInt32 + i * Me.IntPtrSize * 20)
+                                iptr = New IntPtr(Me.handle.ToInt64 + i * Me.IntPtrSize * If(Me.IntPtrSize = 8, 17, 20))
                             Case Else
                                 ' Levels outside 1 to 6 return Nothing.
                                 Return Nothing
