@@ -264,6 +264,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
         End Try
     End Sub
     Private Function PDFPrintPreview(ByVal Filename As IData, ByVal ButtonID As IData, ByVal ID As IData, ByVal result As IData) As Boolean
+        Dim myprint As fprint = Nothing
         Try
             ' Cleared so a result from an earlier call cannot be returned by this one.
             print.printresult = 0
@@ -294,7 +295,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
             ' Otherwise it is replaced by print.printresult.
             result.AsNumber = 1
             ' Start Preview
-            Dim myprint As New fprint(Filename.AsText)
+            myprint = New fprint(Filename.AsText)
             Dim useprintsettingsfrombutton As Boolean = False
             Select Case ButtonID.AsNumber
                 Case 0
@@ -329,6 +330,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
 
         Catch ex As Exception
             mylog.AddLogData("PDFPrintPreview", ex.Message, True)
+            If myprint IsNot Nothing Then myprint.Dispose()
             ' Errors are logged and still reported as handled, so the host only sees the outcome
             ' through result.
             Return True
@@ -397,6 +399,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
             createtempwin()
             Dim myprint As New fprint(Filename.AsText)
             myprint.printbuttondirekt(CInt(ButtonID.AsNumber), myaction)
+            myprint.Dispose()
             print.iniisok = False
             result.AsNumber = print.printresult
             Return True

@@ -55,6 +55,7 @@ Public Sub DoWork()
                 End If
 
             Catch ex As Exception
+                serialize.mylog.AddLogData("PDFPrintInit_Timer", ex.Message, True)
             End Try
             ' Keeps the preview window alive. It ends only when the shared container becomes
             ' Nothing or RequestStop is called, and it checks every 100 ms while pumping messages.

@@ -231,6 +231,8 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
 
             Try
                 If debugmode Then MsgBox("3 - set active printer" & mysettings.PName_Butt(xindex))
+                ' The active printer is the default printer.
+                PDFPRinterInstance = New PrinterSettings().PrinterName
                 ' Keeps only the text before " on ". For example, "Laser on Ne01:" gives "Laser".
                 start = InStr(1, PDFPRinterInstance, " on ", CompareMethod.Text)
                 If start > 0 Then

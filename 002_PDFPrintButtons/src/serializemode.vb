@@ -99,7 +99,8 @@ Module serialize
             streamfromfile = True
         Catch ex As Exception
             ' On failure the result stays False and mysettings keeps the defaults, because the
-            ' assignment never ran.
+            ' assignment never ran. The file is closed so that a later save can write it.
+            If mystream IsNot Nothing Then mystream.Close()
             mylog.AddLogData("StreamFromFile:", ex.Message, True)
         End Try
     End Function
@@ -125,12 +126,13 @@ Module serialize
             ' löstreamtofile.
             Dim strx As New IO.FileStream(filename, IO.FileMode.Open)
 
-            MsgBox("6b")
-            MsgBox("6c")
-            MsgBox("6^d")
+            ' The step messages show only in debug mode, as print's do.
+            If debugmode Then MsgBox("6b")
+            If debugmode Then MsgBox("6c")
+            If debugmode Then MsgBox("6^d")
             strx.Close()
             mylog.AddLogData("StreamFromFile:", "Loaded " & filename, False)
-            MsgBox("6")
+            If debugmode Then MsgBox("6")
             ' CType throws if xxobj holds another type. That is logged and False is returned.
             mysettings = CType(My.Settings.xxobj, Settingsm)
             ausgang = True

@@ -170,4 +170,30 @@ Public Class PluginTests
         print.loadsettings()
         Assert.Equal("im Speicher", serialize.mysettings.OCaption_Butt(1))
     End Sub
+
+    <Fact>
+    Public Sub BinaryLoad_ShowsNoDialog()
+        Dim s As Settingsm = FreshSettings()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "settings.bin")
+        IO.File.WriteAllText(file, "")
+        Dim load As New Threading.Thread(Sub() serialize.löstreamfromfile(file))
+        load.IsBackground = True
+        load.Start()
+        Assert.True(load.Join(5000))
+        serialize.mysettings = s
+    End Sub
+
+    <Fact>
+    Public Sub PrintOut_NamesTheButtonsPrinterWhenAnotherIsActive()
+        Dim s As Settingsm = FreshSettings()
+        SetButton(s, 1, "StubMono", "Eins")
+        Dim shown As Boolean = False
+        WhenShown(Of Form)(Sub(f)
+                               shown = True
+                               f.Close()
+                           End Sub)
+        print.printoutnew(1)
+        Check()
+        Assert.True(shown)
+    End Sub
 End Class
