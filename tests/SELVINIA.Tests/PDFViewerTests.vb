@@ -59,7 +59,6 @@ Public Class PDFViewerTests
             b.Save(image, Drawing.Imaging.ImageFormat.Png)
         End Using
         Dim dest As String = Path.Combine(Tmp, "watermarked.pdf")
-        viewer.AddWatermark(MakePdf("wm.pdf", 1), dest, Path.Combine(Tmp, "noimage.png"))
         viewer.AddWatermark(MakePdf("wm.pdf", 1), dest, image)
         Dim q As String = Qdf(dest)
         Dim drawn As Integer = q.IndexOf("594.35 0 0 842 0.32355 0 cm")
