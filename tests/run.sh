@@ -7,7 +7,7 @@ export MONO_IOMAP=all
 dotnet build tests/SELVINIA.Tests/SELVINIA.Tests.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build examples/ViewerExample/ViewerExample.vbproj -nologo -v q -clp:ErrorsOnly
 dotnet build tests/PDFPrintButtons.Tests/PDFPrintButtons.Tests.vbproj -nologo -v q -clp:ErrorsOnly
-node --check 001_SELVINIA/src/JRPDFPRINT.js
+node --check SELVINIA/JRPDFPRINT.js
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 status=0
 rm -f /tmp/xunit.out
