@@ -1051,16 +1051,16 @@ Public Class PDFViewer
                 setintern_Color = Print_Color.NoChange
                 If SetColormodebyapi Then
                     If setprinteroption.Information.PrinterInfoQ.CanProcessColor Then
-                        ' colormode 1 is monochrome and 2 is colour. The printer's current
-                        ' colour setting is saved before the new one is chosen.
+                        ' The printer's current colour setting is saved before the new one is
+                        ' chosen.
                         Select Case m_printersettings.PrintMonochrom
-                            Case 1 'MONOCHROM
+                            Case colormode.Monochrom
                                 setintern_Color = setprinteroption.Information.PrinterInfo2.DevMode.Color
                                 isSetcolormode = Print_Color.MONOCHROME
-                            Case 2 ' color
+                            Case colormode.Color
                                 setintern_Color = setprinteroption.Information.PrinterInfo2.DevMode.Color
                                 isSetcolormode = Print_Color.COLOR
-                            Case 0
+                            Case colormode.NotSet
                         End Select
                     End If
                 End If
@@ -1069,19 +1069,19 @@ Public Class PDFViewer
                 setintern_Duplex = Page_Duplex.NoChange
                 If SetDuplexbyapi Then
                     If setprinteroption.Information.PrinterInfoQ.CanDuplex Then
-                        ' duplexmode maps as 1 (flip on long edge) to VERTICAL, 2 (flip on
-                        ' short edge) to HORIZONTAL and 3 to SIMPLEX; 0 changes nothing.
+                        ' Flip on the long edge is VERTICAL and flip on the short edge is
+                        ' HORIZONTAL; None changes nothing.
                         Select Case m_printersettings.Duplex
-                            Case 1
+                            Case duplexmode.DUPLEXFLIPLONGEDGE
                                 setintern_Duplex = setprinteroption.Information.PrinterInfo2.DevMode.Duplex
                                 isSetDuplexmode = Page_Duplex.VERTICAL
-                            Case 2
+                            Case duplexmode.DUPLEXFLIPSHORTEDGE
                                 setintern_Duplex = setprinteroption.Information.PrinterInfo2.DevMode.Duplex
                                 isSetDuplexmode = Page_Duplex.HORIZONTAL
-                            Case 3
+                            Case duplexmode.SIMPLEX
                                 setintern_Duplex = setprinteroption.Information.PrinterInfo2.DevMode.Duplex
                                 isSetDuplexmode = Page_Duplex.SIMPLEX
-                            Case 0
+                            Case duplexmode.None
                         End Select
                     End If
                 End If
@@ -1093,13 +1093,13 @@ Public Class PDFViewer
                     setintern_collate = Printer_Collate.NoChange
                     If setprinteroption.Information.PrinterInfoQ.CanCollate Then
                         Select Case m_printersettings.Sort
-                            Case 1
+                            Case collate.SortON
                                 setintern_collate = setprinteroption.Information.PrinterInfo2.DevMode.Collate
                                 isSetCollatemode = Printer_Collate.[TRUE]
-                            Case 2
+                            Case collate.SortOff
                                 setintern_collate = setprinteroption.Information.PrinterInfo2.DevMode.Collate
                                 isSetCollatemode = Printer_Collate.[FALSE]
-                            Case 0
+                            Case collate.NotSet
                         End Select
 
                     End If

@@ -475,14 +475,13 @@ Friend Class fprintdialog
     End Sub
 
     Private Sub cboscalehandl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboscalehandl.SelectedIndexChanged
-        ' Index 3 is "Mehrere Seiten pro Blatt" and index 4 is "Broschürendruck". Both must stay
-        ' in the order of the items added in IniForm.
+        ' The items added in IniForm follow PDFViewer.scalehandling, so the index is the mode.
         Select Case Me.cboscalehandl.SelectedIndex
-            Case 3
+            Case PDFViewer.scalehandling.NUp
                 Me.pnlnup.Visible = True
                 Me.pnlbookl.Visible = False
                 Me.pnlstandopt.Visible = False
-            Case 4
+            Case PDFViewer.scalehandling.Booklet
                 Me.pnlbookl.Visible = True
                 Me.pnlnup.Visible = False
                 Me.pnlstandopt.Visible = False
