@@ -496,11 +496,11 @@ Public Class PDFViewer
             ' no key matches, nothing is installed.
             If myver.Contains(xsearchver(xverswitcher)) Then
                 xtargetfull = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), xinstall(xverswitcher) + xtarget(xverswitcher) + "\" + myfilename)
-                Dim myversson As Integer = My.Settings.currentjsver
+                Dim storedversion As Integer = My.Settings.currentjsver
                 ' Raising this number forces the script to be copied over an existing file on
                 ' the next check, because the stored currentjsver is then lower.
-                Dim myversserx As Integer = 2
-                If System.IO.File.Exists(xtargetfull) = False Or myversson < myversserx Then
+                Dim scriptversion As Integer = 2
+                If System.IO.File.Exists(xtargetfull) = False Or storedversion < scriptversion Then
                     xGlobal.mylog.AddLogData("Checkscript:", "install for version" + xsearchver(xverswitcher), False)
                     xtargetfull = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), xinstall(xverswitcher) + xtarget(xverswitcher))
                     Dim ydir As New System.IO.DirectoryInfo(xtargetfull)
@@ -519,7 +519,7 @@ Public Class PDFViewer
                         xtargetfull = System.IO.Path.Combine(xtargetfull, myfilename)
                         ' Overwrite is allowed so that an older script is replaced when the
                         ' stored version is behind.
-                        If System.IO.File.Exists(xtargetfull) = False Or myversson < myversserx Then System.IO.File.Copy(xpseudoinsname, xtargetfull, True)
+                        If System.IO.File.Exists(xtargetfull) = False Or storedversion < scriptversion Then System.IO.File.Copy(xpseudoinsname, xtargetfull, True)
                         xinstalled = True
                     Catch ex As Exception
                         xGlobal.mylog.AddLogData("Checkscript:", "copy error " + ex.Message, True)
@@ -532,7 +532,7 @@ Public Class PDFViewer
                     ' The version is stored even when the copy failed. A later run retries
                     ' only while the file is still missing.
                     Try
-                        My.Settings.currentjsver = myversserx
+                        My.Settings.currentjsver = scriptversion
                         My.Settings.Save()
                     Catch ex As Exception
                         xGlobal.mylog.AddLogData("Checkscript:", " can not update version Info ", True)
@@ -778,7 +778,7 @@ Public Class PDFViewer
                         Makeviewersettings = False
                         'set Printername, FromPage, ToPage, Silent, Copycount, Reverse, Monochrom, Oddeven, PageScaling, FickAndCenter,
                         'PrintContent,  hPickTrayByPDFSize, BookletBinding, BookletDuplex, BookletSubsetFrom, BookletSubsetTo, BookletNuP, NumPagesH, NumPagesV, nUpPageBorder 
-                        Dim drucker_silent As String
+                        Dim drucker_dialog As String
                         Dim drucker_copies As String
                         Dim drucker_reverse As String
                         Dim drucker_monoc As String
@@ -788,7 +788,7 @@ Public Class PDFViewer
                         Dim drucker_picktr As String
                         Dim drucker_bookle As String
                         Dim drucker_nupbor As String
-                        Dim drucker_colcou As String
+                        Dim drucker_nupord As String
                         Dim drucker_bookletbinding As String
                         Dim drucker_bookletDuplexMode As String
                         Dim drucker_BookletDuplexSubsetfrom As String
@@ -804,14 +804,14 @@ Public Class PDFViewer
 
                         drucker_Nupnumh = CStr(MyPrinterSett.nUpNumPagesH)
                         drucker_Nupnumv = CStr(MyPrinterSett.nUpNumPagesV)
-                        drucker_colcou = CStr(MyPrinterSett.nUpPageOrder)
+                        drucker_nupord = CStr(MyPrinterSett.nUpPageOrder)
                         drucker_Fromp = CStr(MyPrinterSett.Getfrompage)
                         drucker_Top = CStr(MyPrinterSett.Gettopage)
                         Dim drucker_startcontent As Integer
                         If MyPrinterSett.Action = PrintAction.WithDialog Then
-                            drucker_silent = "1"
+                            drucker_dialog = "1"
                         Else
-                            drucker_silent = "0"
+                            drucker_dialog = "0"
                         End If
                         drucker_copies = CStr(MyPrinterSett.Copies)
                         If MyPrinterSett.PrintReverse = True Then
@@ -856,11 +856,11 @@ Public Class PDFViewer
                         ' receiving script must change with it. The printer name has its \ and '
                         ' escaped, so a name such as \\server\Bob's stays one script string.
                         stamper.JavaScript = "Messg('" + Replace(Replace(MyPrinterSett.Printername, "\", "\\"), "'", "\'") + "'," + drucker_Fromp + "," + _
-                            drucker_Top + ",'" + drucker_silent + "'," + _
+                            drucker_Top + ",'" + drucker_dialog + "'," + _
                             drucker_copies + ",'" + drucker_reverse + "','" + drucker_monoc + "','" + _
                             drucker_oddeve + "','" + drucker_scalin + "','" + drucker_rotate + "','" + _
                             drucker_startcontent.ToString + "','" + drucker_picktr + "','" + drucker_bookletbinding + "','" + drucker_bookletDuplexMode + "','" + drucker_BookletDuplexSubsetfrom + "','" + drucker_BookletDuplexSubsetTo + "','" + drucker_bookle + "','" + _
-                            drucker_Nupnumh + "','" + drucker_Nupnumv + "','" + drucker_nupbor + "','" + drucker_colcou + "','" + _
+                            drucker_Nupnumh + "','" + drucker_Nupnumv + "','" + drucker_nupbor + "','" + drucker_nupord + "','" + _
                             Zoom.ToString + "','" + Zoomvalmode.ToString + "','" + Tolayout.ToString + "');"
                     End If
                 End If
@@ -1285,11 +1285,11 @@ Public Class PDFViewer
         End Try
     End Sub
 
-    Public Sub setZoom(ByVal Zomm As String)
+    Public Sub setZoom(ByVal Zoom As String)
         Try
             ' CSng parses with the current culture. Text that is not a number throws and is
             ' only logged.
-            axpdf1.setZoom(CSng(Zomm))
+            axpdf1.setZoom(CSng(Zoom))
         Catch ex As Exception
             xGlobal.mylog.AddLogData("setZoom:", ex.Message, True)
         End Try

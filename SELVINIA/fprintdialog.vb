@@ -40,8 +40,8 @@ Friend Class fprintdialog
                 'wenn kein Printername in den xglobals vorhanden ist, dann
                 'wir fuer diese der Default Drucker genommen
                 If xsett.Printername = "" Then
-                    Dim wsects As New PrinterSettings
-                    xsett.Printername = wsects.PrinterName
+                    Dim defaultsettings As New PrinterSettings
+                    xsett.Printername = defaultsettings.PrinterName
                     xsett.Binnum = ""
                 End If
                 'und nun schauen welcher  in den Settings enthalten ist
@@ -498,7 +498,7 @@ Friend Class fprintdialog
         Me.rbseiten.Checked = True
     End Sub
 
-    Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUpleft.ValueChanged
+    Private Sub NUpleft_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUpleft.ValueChanged
         ' Disabling and re-enabling restarts the 1000 ms countdown, so the preview is rebuilt
         ' once, one second after the last margin change, not on every click.
         Me.Timer1.Enabled = False

@@ -201,8 +201,8 @@ Namespace qPrintComponent
         ''' <summary>
         ''' True only when every bit of the mask is set in the stored value.
         ''' </summary>
-        Private Function GetPrinterAttributes(ByVal fwt As PrinterAttributes) As Boolean
-            Dim [set] As Integer = CInt(fwt)
+        Private Function GetPrinterAttributes(ByVal attribute As PrinterAttributes) As Boolean
+            Dim [set] As Integer = CInt(attribute)
             Return (Attributes And [set]) = [set]
         End Function
 
@@ -211,8 +211,8 @@ Namespace qPrintComponent
         ''' earlier change. For example &amp;H44 with Direct (&amp;H2) and True gives &amp;H46,
         ''' and &amp;H46 with False gives &amp;H44.
         ''' </summary>
-        Private Sub SetPrinterAttributes(ByVal fwt As PrinterAttributes, ByVal value As Boolean)
-            Dim [set] As Integer = CInt(fwt)
+        Private Sub SetPrinterAttributes(ByVal attribute As PrinterAttributes, ByVal value As Boolean)
+            Dim [set] As Integer = CInt(attribute)
             Dim local As Integer = Attributes
             If value = False Then
                 local = local And Not [set]
