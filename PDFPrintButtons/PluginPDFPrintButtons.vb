@@ -203,12 +203,12 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
     Private Function PDFInitialize(ByVal ID As IData, ByVal result As IData) As Boolean
         Try
             opensettings()
-            If print.fstlinitimer Is Nothing OrElse print.fstlinitimer.IsAlive = False Then
+            If print.fstlthread Is Nothing OrElse print.fstlthread.IsAlive = False Then
                 print.fstl = New fastloading
-                print.fstlinitimer = New Thread(AddressOf print.fstl.DoWork)
-                print.fstlinitimer.SetApartmentState(ApartmentState.STA)
-                print.fstlinitimer.IsBackground = True
-                print.fstlinitimer.Start()
+                print.fstlthread = New Thread(AddressOf print.fstl.DoWork)
+                print.fstlthread.SetApartmentState(ApartmentState.STA)
+                print.fstlthread.IsBackground = True
+                print.fstlthread.Start()
             End If
             result.AsNumber = 0
             Return True

@@ -45,7 +45,7 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
     Public fastload_mypdfprinter As PDFprintera  'container zur verwaltung der druckereinstellungen
     Public fastload_mytempcontainer As CoolPrintPreviewDialog
 
-    Public fstlinitimer As Threading.Thread
+    Public fstlthread As Threading.Thread
 
     Public fstl As fastloading
 
@@ -188,7 +188,7 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
     'läuft nachdem der liboxitem mit index x weiter und druckt alle mit automatik
     Private Function printout(ByVal xindex As Integer)
 
-        Dim PDFPRinterInstance As Object
+        Dim activeprinter As String
         Dim start As Long
         Dim printername As String
         Dim useduplexmode As Boolean
@@ -232,13 +232,13 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
             Try
                 If debugmode Then MsgBox("3 - set active printer" & mysettings.PName_Butt(xindex))
                 ' The active printer is the default printer.
-                PDFPRinterInstance = New PrinterSettings().PrinterName
+                activeprinter = New PrinterSettings().PrinterName
                 ' Keeps only the text before " on ". For example, "Laser on Ne01:" gives "Laser".
-                start = InStr(1, PDFPRinterInstance, " on ", CompareMethod.Text)
+                start = InStr(1, activeprinter, " on ", CompareMethod.Text)
                 If start > 0 Then
-                    printername = Trim(Left(PDFPRinterInstance, start))
+                    printername = Trim(Left(activeprinter, start))
                 Else
-                    printername = Trim(PDFPRinterInstance)
+                    printername = Trim(activeprinter)
                 End If
 
                 If printername <> mysettings.PName_Butt(xindex) Then

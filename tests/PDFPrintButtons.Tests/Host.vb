@@ -71,7 +71,7 @@ Friend Module Host
             CallFm("PDFInitialize", "1")
             WaitForFastLoad()
             CallFm("PDFDispose", "1")
-            print.fstlinitimer.Join()
+            print.fstlthread.Join()
         End If
         serialize.mysettings = New Settingsm
         Return serialize.mysettings

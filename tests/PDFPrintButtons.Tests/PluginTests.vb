@@ -29,7 +29,7 @@ Public Class PluginTests
         Assert.False(window.ShowInTaskbar)
         Assert.True(window.Right < 0 AndAlso window.Bottom < 0)
         Assert.Equal(0, CallFm("PDFDispose", "1"))
-        Assert.True(print.fstlinitimer.Join(10000))
+        Assert.True(print.fstlthread.Join(10000))
         Assert.True(window.IsDisposed)
         print.mypdfprinter = Nothing
         print.mytempcontainer = Nothing
