@@ -486,7 +486,6 @@ Public Class PDFViewer
         xtarget(9) = "\javascripts"
 
         Dim xinstalled As Boolean = False
-        Dim xtargetcandidat As String = ""
         Dim xtargetfull As String = ""
         Dim xpseudoinsname As String = ""
         For xverswitcher As Long = 0 To verscount - 1
@@ -564,7 +563,6 @@ Public Class PDFViewer
         Dim marginWriter As iTextSharp.text.pdf.PdfWriter = Nothing
         Dim marginStream As FileStream = Nothing
         Dim rotation1 As Integer = 0
-        Dim currentPageSize As iTextSharp.text.Rectangle
 
         padding_left = Currentmargin.left
         padding_right = Currentmargin.right
@@ -635,7 +633,6 @@ Public Class PDFViewer
     ''' </summary>
     Private Function AddWatermarkImage(ByVal sourceFile As String, ByVal outputFile As String, ByVal watermarkImage As String, ByVal MyViewerSettings As PDFViewerSettings, ByVal MyPrinterSett As PDFPrinterSettings) As Boolean
         Dim retval As Boolean = False
-        Dim success As Boolean = False
         Dim watermark As iTextSharp.text.Image = Nothing
         Dim reader As iTextSharp.text.pdf.PdfReader = Nothing
         Dim firstpagesize As iTextSharp.text.Rectangle
@@ -643,7 +640,6 @@ Public Class PDFViewer
         Dim stamper As iTextSharp.text.pdf.PdfStamper = Nothing
         Dim outputStream As FileStream = Nothing
         Dim inputFile As String = sourceFile
-        Dim writer As iTextSharp.text.pdf.PdfWriter = Nothing
         Dim cb As iTextSharp.text.pdf.PdfContentByte = Nothing
         watermark = Nothing
         cb = Nothing

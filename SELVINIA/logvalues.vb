@@ -15,11 +15,10 @@ Friend Class logvalues
     Public Sub AddLogData(ByVal MyModule As String, ByVal MyMessage As String, ByVal iserror As Boolean)
 
         Dim newdata As logdatas
-        Dim olddata As logdatas
         ' The queue is trimmed to maxentry before the new entry is added, so up to 11 are kept: 11
         ' held, trimmed to 10, enqueue brings it back to 11. The oldest entries go first.
         While log_Queue.Count > maxentry
-            olddata = DirectCast(log_Queue.Dequeue, logdatas)
+            log_Queue.Dequeue()
         End While
         newdata.mydatetime = Now
         newdata.mymodule = MyModule
@@ -36,7 +35,6 @@ Friend Class logvalues
         tomsg = log_Queue.GetEnumerator
         Do While tomsg.MoveNext
             strg = ""
-            Dim myType As Type = tomsg.Current.GetType
             log_values = DirectCast(tomsg.Current, logdatas)
             strg += " " & log_values.mydatetime.ToString("T")
             If log_values.iserror = True Then
@@ -61,7 +59,6 @@ Friend Class logvalues
         Dim tomsg As IEnumerator
         tomsg = log_Queue.GetEnumerator
         Do While tomsg.MoveNext
-            Dim myType As Type = tomsg.Current.GetType
             log_values = DirectCast(tomsg.Current, logdatas)
             If log_values.iserror = True Then
                 Return True

@@ -242,7 +242,7 @@ Namespace qPrintComponent
         End Property
 
         Public Overrides Function ToString() As String
-            Return [Enum].Format(GetType(Status), CObj(_status), "g")
+            Return [Enum].Format(GetType(Status), _status, "g")
         End Function
     End Class
 End Namespace

@@ -386,9 +386,9 @@ Namespace qPrintComponent
                     Select Case type
                         Case PtrType.SHORT
                             ' ReadInt16 is signed, so an entry above 32767 comes back negative.
-                            col.Add(CInt(System.Runtime.InteropServices.Marshal.ReadInt16(mem, size * i)))
+                            col.Add(System.Runtime.InteropServices.Marshal.ReadInt16(mem, size * i))
                         Case PtrType.INTEGER
-                            col.Add(CInt(System.Runtime.InteropServices.Marshal.ReadInt32(mem, size * i)))
+                            col.Add(System.Runtime.InteropServices.Marshal.ReadInt32(mem, size * i))
                         Case PtrType.LONG
                             ' An 8-byte entry is a pair of 32-bit values, such as the X and Y of
                             ' a resolution; the first of the two is read.

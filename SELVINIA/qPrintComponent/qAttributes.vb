@@ -38,7 +38,7 @@ Namespace qPrintComponent
 
         Public Overrides Function ToString() As String
             ' Lists the set flags by name; for example &H44 gives "Default, Local".
-            Return [Enum].Format(GetType(qAttributes.PrinterAttributes), CObj(_attributes), "g")
+            Return [Enum].Format(GetType(qAttributes.PrinterAttributes), _attributes, "g")
         End Function
 
         <System.ComponentModel.Description("Indicates the printer is the default printer in the system.")> _
