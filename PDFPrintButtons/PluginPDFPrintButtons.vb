@@ -302,7 +302,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
                     ' global settings from preview dialog
                     myprint.GetPreviewPrinterSettings(False)
                     print.currentprintbutton = -1
-                Case CDbl(1) To CDbl(8) ' 1 bis 8 !!!
+                Case 1 To 8 ' 1 bis 8 !!!
                     ' settings from an selected button
                     myprint.GetPrinterSettings(CInt(ButtonID.AsNumber))
                     useprintsettingsfrombutton = True

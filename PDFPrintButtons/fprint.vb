@@ -378,11 +378,9 @@ Public Class fprint
     Private Sub printoutnew(ByVal xindex As Integer, ByVal Do_overwrite_Action As Settingsm.printaktion)
         Dim xstart As Byte, badd As Byte
         xstart = CByte(xindex)
-        Dim i As Integer
         badd = 0
         Try
             Try
-                i = xindex
                 ' ReDim gives indexes 0 to MaxPrintButtons, so button numbers serve directly as
                 ' indexes.
                 ReDim printjobdone(MaxPrintButtons)

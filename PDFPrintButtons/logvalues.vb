@@ -24,11 +24,10 @@ Class logvalues
     Public Sub AddLogData(ByVal MyModule As String, ByVal MyMessage As String, ByVal iserror As Boolean)
         'remove the oldest error
         Dim MyLogData As New logdatas
-        Dim MydeQueuelogdatas As New logdatas
         ' The queue is trimmed only while it holds more than 50 entries, and before the new one is
         ' added, so it can reach 51 entries. The oldest entries are dropped first.
         Do While log_Queue.Count > maxentry
-            MydeQueuelogdatas = CType(log_Queue.Dequeue, logdatas)
+            log_Queue.Dequeue()
         Loop
         MyLogData.mydatetime = Now
         MyLogData.mymodule = MyModule
@@ -46,7 +45,6 @@ Class logvalues
         myenumerator = log_Queue.GetEnumerator()
         While myenumerator.MoveNext()
             Dim messagestr As String = ""
-            Dim DataTemp As Type = myenumerator.Current.GetType
             LogData_Queue_Item = CType(myenumerator.Current(), logdatas)
             ' "T" is the long time pattern of the current culture, so the time format follows the
             ' user's locale.
@@ -73,7 +71,6 @@ Class logvalues
 
         myenumerator = log_Queue.GetEnumerator()
         While myenumerator.MoveNext()
-            Dim DataTemp As Type = myenumerator.Current.GetType
             LogData_Queue_Item = CType(myenumerator.Current(), logdatas)
             If LogData_Queue_Item.iserror Then
                 Return True

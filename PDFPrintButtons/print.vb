@@ -87,13 +87,10 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
     ''' </summary>
     Public Sub Printwithnetdialog(ByVal vbnetdialog As Boolean, ByVal pdfdialog As Boolean)
         Dim waitloops As Integer
-        Dim currentsettings As Object
         Dim i As Long
 
         Try
             If vbnetdialog Then
-                currentsettings = New Object
-                currentsettings = mypdfprinter.PDFViewerInstance.CurrentPrinterSettings
                 If mypdfprinter.PDFViewerInstance.GetSettingsFromDialog(filetoprint, mypdfprinter.PrinterSettingsInstance) Then
                     ' The dialog has already collected the user's choices, so the job itself goes
                     ' out silently and the user is not asked a second time.
@@ -148,22 +145,13 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
     ''' 1→3→1 prints 1 and 3 and then stops.
     ''' </summary>
     Public Sub printoutnew(ByVal xindex As Integer)
-        Dim PDFPRinterInstance As Object
-        Dim start As Long
-        Dim l As Boolean = False
-
-        Dim x As Integer = xindex
-
         ' ReDim without Preserve clears every done flag, so each call starts a fresh chain. Valid
         ' indexes are 0..MaxPrintButtons; a larger index throws, and the Catch logs it.
         ReDim printjobdone(MaxPrintButtons)
 
         Try
-            If l = False Then
-                printout(xindex)    'print again the first time
-            End If
+            printout(xindex)    'print again the first time
 
-            l = False
             printjobdone(xindex) = True
             Do
                 If mysettings.PNextButt(xindex) > 0 Then
@@ -319,7 +307,6 @@ Module print    'Modul das die unterprogramme enthält, die am meisten zentral b
     ''' </summary>
     Public Sub pShell(ByVal sWhat As String)
         Try
-            Dim oShell As New System.Diagnostics.Process
             System.Diagnostics.Process.Start(sWhat)
         Catch ex As Exception
             MsgBox(language.Getlangtext(150) & "'" & sWhat & "'" & vbCrLf & vbCrLf & "[" & ex.Message & "]")

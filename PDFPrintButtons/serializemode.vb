@@ -26,7 +26,7 @@ Module serialize
     Function löstreamtofile(ByVal filename As String) As Boolean
         ' The settings object is stored in My.Settings.xxobj and saved before the file is written,
         ' so it is kept there even when the file write fails.
-        My.Settings.xxobj = CType(mysettings, Object)
+        My.Settings.xxobj = mysettings
 
         My.Settings.Save()
         Try
@@ -107,8 +107,6 @@ Module serialize
     Function löstreamfromfile(ByVal filename As String) As Boolean
         Dim ausgang As Boolean
         mysettings = New Settingsm
-        Dim b As New BinaryFormatter
-        Dim c As New BinaryFormatter
 
         Try
             ' As in streamfromfile, a missing file returns True with defaults.
