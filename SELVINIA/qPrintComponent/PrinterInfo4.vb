@@ -23,7 +23,7 @@ Namespace qPrintComponent
         End Function
         <ComponentModel.DisplayName("Printer Name")> _
         <ComponentModel.Description("The name of the printer (local or remote).")> _
-         Friend ReadOnly Property PrinterName4() As String
+         Friend ReadOnly Property PrinterName() As String
             Get
                 Return Me.GetStringField(0)
             End Get
