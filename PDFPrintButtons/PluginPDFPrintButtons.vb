@@ -263,7 +263,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
             mylog.AddLogData("PDFPrintInit_Timer", ex.Message, True)
         End Try
     End Sub
-    Private Function PDFPrintPreview(ByVal Filename As IData, ByVal ButtonID As IData, ByVal ID As IData, ByVal result As IData) As Boolean
+    Private Function PDFPrintPreview(ByVal Filename As IData, ByVal ButtonID As IData, ByVal Action As IData, ByVal result As IData) As Boolean
         Dim myprint As fprint = Nothing
         Try
             ' Cleared so a result from an earlier call cannot be returned by this one.
@@ -277,10 +277,10 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
             End If
             Dim myaction As Settingsm.printaktion
             myaction = Settingsm.printaktion.notdefined
-            ' Here ID is a print action: 1 prints directly, 2 shows the print dialog, and anything
-            ' else leaves it undefined. PDFPrint and PDFPrintSettings instead pass ID as text to
-            ' the registration.
-            Select Case ID.AsNumber
+            ' The host's ID is a print action here: 1 prints directly, 2 shows the print dialog,
+            ' and anything else leaves it undefined. PDFPrint and PDFPrintSettings instead pass ID
+            ' as text to the registration.
+            Select Case Action.AsNumber
                 Case 1
                     myaction = settingsm.printaktion.Directprint
                 Case 2
@@ -374,7 +374,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
             Return True
         End Try
     End Function
-    Private Function PDFPrintOut(ByVal Filename As IData, ByVal ButtonID As IData, ByVal ID As IData, ByVal result As IData) As Boolean
+    Private Function PDFPrintOut(ByVal Filename As IData, ByVal ButtonID As IData, ByVal Action As IData, ByVal result As IData) As Boolean
         Try
 
             ' Unlike the preview, only the preset buttons 1 to 8 are accepted here.
@@ -386,7 +386,7 @@ Partial Public Class PluginPDFPrintButtons : Implements IPlugin
             result.AsNumber = 0
             Dim myaction As Settingsm.printaktion
             myaction = Settingsm.printaktion.notdefined
-            Select Case ID.AsNumber
+            Select Case Action.AsNumber
                 Case 1
                     myaction = settingsm.printaktion.Directprint
                 Case 2
